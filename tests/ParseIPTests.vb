@@ -1,0 +1,22 @@
+Public Class ParseIPTests
+    <Fact>
+    Sub SpacesFromTheMaskedBoxAndLeadingZerosGiveThePlainAddress()
+        Dim ok As Boolean
+        Assert.Empty(Answer(Sub() Assert.Equal("192.168.1.5", parseIP(" 192.168.  1. 05", "IP-Adress", ok))))
+        Assert.True(ok)
+    End Sub
+
+    <Theory>
+    <InlineData("")>
+    <InlineData("192.168.1")>
+    <InlineData("192.168.1.256")>
+    <InlineData("192.168.a.1")>
+    Sub AWrongAddressNamesTheFieldAndIsNotOk(text As String)
+        Dim ok As Boolean = True
+        Dim result As String = Nothing
+        Dim messages = Answer(Sub() result = parseIP(text, "Gateway", ok))
+        Assert.False(ok)
+        Assert.Equal(text, result)
+        Assert.Contains("Gateway", Assert.Single(messages))
+    End Sub
+End Class
