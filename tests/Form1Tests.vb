@@ -71,7 +71,7 @@ Public Class Form1Tests
     <Fact>
     Sub ANewAddressIsSentAndTheListSearchedAgainShowsIt()
         Try
-            Assert.Empty(Configure("1001", " 192.168. 10. 31", "255.255.255.0"))
+            Assert.Empty(Configure("1001", " 192.168. 10. 031", "255.255.255.0"))
             Assert.Contains("1001 Alpha False 192.168.10.31 255.255.255.0 192.168.10.1 StandIn-1.0 eth0", Rows())
             Assert.False(form.Panel1.Visible)
         Finally

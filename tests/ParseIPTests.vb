@@ -1,11 +1,4 @@
 Public Class ParseIPTests
-    <Fact>
-    Sub SpacesFromTheMaskedBoxAndLeadingZerosGiveThePlainAddress()
-        Dim ok As Boolean
-        Assert.Empty(Answer(Sub() Assert.Equal("192.168.1.5", parseIP(" 192.168.  1. 05", "IP-Adress", ok))))
-        Assert.True(ok)
-    End Sub
-
     <Theory>
     <InlineData("")>
     <InlineData("192.168.1")>
