@@ -15,10 +15,11 @@ Module Program
         socket.EnableBroadcast = True
         Do
             Dim sender As New IPEndPoint(IPAddress.Any, 0)
-            Dim tok As String() = Encoding.ASCII.GetString(socket.Receive(sender)).Split(" "c)
+            Dim request As String = Encoding.ASCII.GetString(socket.Receive(sender))
+            Dim tok As String() = request.Split(" "c)
             For Each played In devices
                 Dim answer As String = Nothing
-                If String.Join(" ", tok) = "0 1 A" Then
+                If request = "0 1 A" Then
                     ' Fields 6 to 15; CybeTro reads 7 (OS version), 11 (MAC address), 15 (processor).
                     answer = String.Join(" ", played) & " - StandIn-1.0 - - - 02-00-00-00-" & played(0) & " - - - StandInCPU"
                 ElseIf tok.Length = 6 AndAlso tok(0) = played(0) AndAlso tok(1) = "5" Then
