@@ -105,8 +105,8 @@ Public Class Form1
         If answer = "" Then answer = "no answer !"
         lblWait.Visible = False
 
-        ' The reply ends in " 1" on success and " 0" on a rejected configuration. Anything else is
-        ' shown to the user as it was received.
+        ' The reply ends in " 1" on success and " 0" on a rejected configuration. Anything else, a
+        ' send error too, is shown to the user as it is.
         Select Case Mid(answer, answer.Length - 1, 2)
             Case " 1"
 
@@ -140,75 +140,75 @@ Public Class Form1
                 Dim ifaceProperties As IPInterfaceProperties = netIface.GetIPProperties()
                 For Each ip In ifaceProperties.UnicastAddresses
                     If ip.Address.AddressFamily = AddressFamily.InterNetwork Then
-                        Dim Sender As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
-                        Sender.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, 1)
-                        ' Each IPv4 address waits at least this long, so a search takes at least
-                        ' 0.5 s per address.
-                        Sender.ReceiveTimeout = 500 '' sonst bleibt die Schleife an Receive hängen ... (Vor Bind() !!!)
-                        Dim EndPoint As New System.Net.IPEndPoint(ip.Address, 8002)
+                        Using Sender As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+                            Sender.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, 1)
+                            ' Each IPv4 address waits at least this long, so a search takes at least
+                            ' 0.5 s per address.
+                            Sender.ReceiveTimeout = 500 '' sonst bleibt die Schleife an Receive hängen ... (Vor Bind() !!!)
+                            Dim EndPoint As New System.Net.IPEndPoint(ip.Address, 8002)
 
-                        ' Binding to the adapter's own address makes the broadcast go out on that
-                        ' adapter and receive on port 8002 there.
-                        Sender.Bind(EndPoint)
-                        Sender.SendTo(sendbuf, groupEP)
-                        Dim recbuf As Integer = 1024
-                        Dim recBytes(recbuf - 1) As Byte
-                        Dim count As Integer
-                        ' This loop ends only when Receive throws, for example on the 500 ms
-                        ' timeout. Each pass handles one reply.
-                        Do
-                            Try
-                                Sender.Receive(recBytes)
+                            ' Binding to the adapter's own address makes the broadcast go out on that
+                            ' adapter and receive on port 8002 there.
+                            Sender.Bind(EndPoint)
+                            Sender.SendTo(sendbuf, groupEP)
+                            Dim recbuf As Integer = 1024
+                            Dim recBytes(recbuf - 1) As Byte
+                            Dim count As Integer
+                            ' This loop ends only when Receive throws, for example on the 500 ms
+                            ' timeout. Each pass handles one reply.
+                            Do
+                                Try
+                                    Dim received As Integer = Sender.Receive(recBytes)
 
-                                For count = 0 To recBytes.Length - 1
-                                    ' NUL bytes are turned into spaces so that Trim and the space
-                                    ' splitting below treat them as separators.
-                                    If recBytes(count) = 0 Then recBytes(count) = 32
-                                Next
-                                Dim s As String = Encoding.ASCII.GetString(recBytes, 0, count - 1).Trim()
-                                Do While InStr(s, "  ") <> 0
-                                    s = Trim(s.Replace("  ", " "))
-                                Loop
+                                    For count = 0 To recBytes.Length - 1
+                                        ' NUL bytes are turned into spaces so that Trim and the space
+                                        ' splitting below treat them as separators.
+                                        If recBytes(count) = 0 Then recBytes(count) = 32
+                                    Next
+                                    Dim s As String = Encoding.ASCII.GetString(recBytes, 0, received).Trim()
+                                    Do While InStr(s, "  ") <> 0
+                                        s = Trim(s.Replace("  ", " "))
+                                    Loop
 
-                                ' A reply needs at least 16 fields, since tok(15) is read. A
-                                ' shorter reply throws, and the Catch ends the loop for this
-                                ' address.
-                                Dim tok As String() = s.Split(" ")
+                                    ' A reply needs at least 16 fields, since tok(15) is read. A
+                                    ' shorter reply is left out, and the loop waits for the next.
+                                    Dim tok As String() = s.Split(" ")
+                                    If tok.Length < 16 Then Continue Do
 
-                                ' Slots are filled from index 1, so BeckCnt is both the count and
-                                ' the last index used.
-                                BeckCnt += 1
+                                    ' Slots are filled from index 1, so BeckCnt is both the count and
+                                    ' the last index used.
+                                    BeckCnt += 1
 
-                                With BECK(BeckCnt)
-                                    .AdapterName = netIface.Name
-                                    .AdapterAdress = ip.Address.ToString
-                                    .SerNum = tok(0)
-                                    .DHCP = (tok(1) = "1")
-                                    .IP = tok(2)
-                                    .Mask = tok(3)
-                                    .Gateway = tok(4)
-                                    .Name = tok(5)
-                                    .OSVersion = tok(7)
-                                    .MACadress = tok(11)
-                                    .ProzessorName = tok(15)
+                                    With BECK(BeckCnt)
+                                        .AdapterName = netIface.Name
+                                        .AdapterAdress = ip.Address.ToString
+                                        .SerNum = tok(0)
+                                        .DHCP = (tok(1) = "1")
+                                        .IP = tok(2)
+                                        .Mask = tok(3)
+                                        .Gateway = tok(4)
+                                        .Name = tok(5)
+                                        .OSVersion = tok(7)
+                                        .MACadress = tok(11)
+                                        .ProzessorName = tok(15)
 
 
-                                    Dim lvItem = New ListViewItem(.SerNum)
-                                    lvItem.SubItems.Add(.Name)
-                                    lvItem.SubItems.Add(.DHCP)
-                                    lvItem.SubItems.Add(.IP)
-                                    lvItem.SubItems.Add(.Mask)
-                                    lvItem.SubItems.Add(.Gateway)
-                                    lvItem.SubItems.Add(.OSVersion)
-                                    lvItem.SubItems.Add(.AdapterName)
-                                    ListView1.Items.Add(lvItem)
-                                End With
+                                        Dim lvItem = New ListViewItem(.SerNum)
+                                        lvItem.SubItems.Add(.Name)
+                                        lvItem.SubItems.Add(.DHCP)
+                                        lvItem.SubItems.Add(.IP)
+                                        lvItem.SubItems.Add(.Mask)
+                                        lvItem.SubItems.Add(.Gateway)
+                                        lvItem.SubItems.Add(.OSVersion)
+                                        lvItem.SubItems.Add(.AdapterName)
+                                        ListView1.Items.Add(lvItem)
+                                    End With
 
-                            Catch
-                                Exit Do
-                            End Try
-                        Loop While Sender.ReceiveTimeout
-                        Sender.Close()
+                                Catch
+                                    Exit Do
+                                End Try
+                            Loop While Sender.ReceiveTimeout
+                        End Using
                     End If
 
                 Next
@@ -252,37 +252,39 @@ Public Class Form1
                     ' first reply there is returned.
                     If ip.Address.ToString() = AdapterAdress Then
 
-                        Dim Sender As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+                        Using Sender As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
 
-                        Sender.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, 1)
-                        Sender.ReceiveTimeout = timeout '' sonst bleibt die Schleife an Receive hängen ... (VOR BIND() usw)!!!!
+                            Sender.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, 1)
+                            Sender.ReceiveTimeout = timeout '' sonst bleibt die Schleife an Receive hängen ... (VOR BIND() usw)!!!!
 
-                        Dim EndPoint As New System.Net.IPEndPoint(ip.Address, 8002)
-                        Sender.Bind(EndPoint)
-                        Sender.SendTo(sendbuf, groupEP)
+                            Dim EndPoint As New System.Net.IPEndPoint(ip.Address, 8002)
+                            Sender.Bind(EndPoint)
+                            Sender.SendTo(sendbuf, groupEP)
 
-                        Dim buf As Integer = 1024
-                        Dim recBytes(buf - 1) As Byte
-                        Dim anz As Integer = 0
-                        Do
-                            Try
-                                anz = Sender.Receive(recBytes)
-                            Catch
-                                Exit Do
-                            End Try
+                            Dim buf As Integer = 1024
+                            Dim recBytes(buf - 1) As Byte
+                            Dim anz As Integer = 0
+                            Do
+                                Try
+                                    anz = Sender.Receive(recBytes)
+                                Catch
+                                    Exit Do
+                                End Try
 
-                        Loop While anz = 0 And Sender.ReceiveTimeout <> 0
+                            Loop While anz = 0 And Sender.ReceiveTimeout <> 0
 
-                        For count = 0 To recBytes.Length - 1
-                            If recBytes(count) = 0 Then recBytes(count) = 32
-                        Next
+                            For count = 0 To recBytes.Length - 1
+                                If recBytes(count) = 0 Then recBytes(count) = 32
+                            Next
 
-                        Sender.Close()
-                        If anz > 0 Then
-                            Return Encoding.ASCII.GetString(recBytes, 0, recBytes.Length - 1).Trim
-                        End If
+                            If anz > 0 Then
+                                Return Encoding.ASCII.GetString(recBytes, 0, recBytes.Length - 1).Trim
+                            End If
+                        End Using
                     End If
                 Next
+            Catch ex As SocketException
+                Return ex.Message
             Catch
             End Try
         Next
