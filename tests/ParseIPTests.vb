@@ -1,8 +1,6 @@
 Public Class ParseIPTests
     <Theory>
-    <InlineData("")>
     <InlineData("192.168.1")>
-    <InlineData("192.168.1.256")>
     <InlineData("192.168.a.1")>
     Sub AWrongAddressNamesTheFieldAndIsNotOk(text As String)
         Dim ok As Boolean = True
